@@ -220,7 +220,8 @@ Public Class Form1
             del = del & "%20" & tt(i)
         Next
 
-        Dim l1 As String = "https://nominatim.openstreetmap.org/search/" & del & "?format=xml&polygon=1&email=info@spectra.example"
+        ' NOMINATIM_URL, when set, points the search at another geocoder (up to and including /search/).
+        Dim l1 As String = If(Environment.GetEnvironmentVariable("NOMINATIM_URL"), "https://nominatim.openstreetmap.org/search/") & del & "?format=xml&polygon=1&email=info@spectra.example"
         Dim url As Uri = New Uri(l1 & "&namedetails=0&extratags=0" & "&limit=1" & "&countrycodes=it")
 
 

@@ -164,6 +164,40 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub MapByAddressFillsTheCoordinatesFromTheGeocoder()
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim search = "http://127.0.0.1:" & CType(free.LocalEndpoint, Net.IPEndPoint).Port & "/search/"
+        free.Stop()
+        Dim stub = Process.Start("mono", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/Geocoder/bin/Debug/net48/Geocoder.exe") & " " & search.Split(":"c, "/"c)(4))
+        Environment.SetEnvironmentVariable("NOMINATIM_URL", search)
+        Dim page = Path.Combine(Path.GetTempPath(), "tempAdd.htm")
+        Try
+            For i = 1 To 100
+                Try
+                    Net.WebRequest.Create(search & "x").GetResponse().Close()
+                    Exit For
+                Catch ex As Net.WebException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Using s As New Session
+                s.Form.addr.Text = "firenze"
+                s.Form.vaiIndirizzo.PerformClick()
+                Assert.Equal("43.7697955 11.2556404", s.Form.lat.Text & " " & s.Form.lng.Text)
+                Assert.Contains("bbox=11.1497900%2C43.7258400%2C11.3379400%2C43.8329200&amp;", File.ReadAllText(page))
+                s.Form.addr.Text = "Atlantide"
+                s.Form.vaiIndirizzo.PerformClick()
+                Assert.Equal("43.7697955 11.2556404", s.Form.lat.Text & " " & s.Form.lng.Text)
+                Assert.Contains("bbox=&amp;", File.ReadAllText(page))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("NOMINATIM_URL", Nothing)
+            stub.Kill()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Ec8SpectrumCalledFromOutside()
         Using f As New MapAPI.Form1
             ' Soil B type 1 (S 1.2, TB 0.15, TC 0.5, TD 2), q 2: plateau 0.3 * 1.2 * 2.5 / 2 = 0.45,
