@@ -61,18 +61,27 @@ Public Class Session
         Return CDbl(Form.param.Rows(i).Cells(1).Value)
     End Function
 
+    Public Const g As Double = 9.81
+    ''' <summary>The coordinates in the window at start.</summary>
+    Public Const Lat0 As Double = 45.82163, Lon0 As Double = 13.486897
+
     ''' <summary>
-    ''' The 1/d-weighted mean of column col over the four grid nodes nearest to (lat, lon), from a
-    ''' grid file in the program's folder; maxId is the largest id of the four.
+    ''' The 1/d-weighted mean of column col over the four grid nodes nearest to (Lat0, Lon0), from
+    ''' a grid file in the program's folder; maxId is the largest id of the four.
     ''' </summary>
-    Public Shared Function Nearest4(ByVal file As String, ByVal headerLines As Integer, ByVal lat As Double, ByVal lon As Double, ByVal col As Integer, Optional ByRef maxId As Integer = 0) As Double
+    Public Shared Function Nearest4(ByVal file As String, ByVal headerLines As Integer, ByVal col As Integer, Optional ByRef maxId As Integer = 0) As Double
         Dim rad = Math.PI / 180
         Dim rows = IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, file)).Skip(headerLines).
             Select(Function(l) l.Split({";"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(x) Double.Parse(x, Globalization.CultureInfo.InvariantCulture)).ToArray()).
-            Select(Function(r) New With {.r = r, .d = 6371 * Math.Acos(Math.Min(1, Math.Sin(lat * rad) * Math.Sin(r(2) * rad) + Math.Cos(lat * rad) * Math.Cos(r(2) * rad) * Math.Cos((lon - r(1)) * rad)))}).
+            Select(Function(r) New With {.r = r, .d = 6371 * Math.Acos(Math.Min(1, Math.Sin(Lat0 * rad) * Math.Sin(r(2) * rad) + Math.Cos(Lat0 * rad) * Math.Cos(r(2) * rad) * Math.Cos((Lon0 - r(1)) * rad)))}).
             OrderBy(Function(n) n.d).Take(4).ToArray()
         maxId = CInt(rows.Max(Function(n) n.r(0)))
         Return rows.Sum(Function(n) n.r(col) / n.d) / rows.Sum(Function(n) 1 / n.d)
+    End Function
+
+    ''' <summary>a/g, F0 and TC* at (Lat0, Lon0) from the grid's triplet at column col.</summary>
+    Public Shared Function Ntc(ByVal col As Integer, Optional ByRef maxId As Integer = 0) As Double()
+        Return {Nearest4("mappaItalia.csv", 3, col, maxId) / g, Nearest4("mappaItalia.csv", 3, col + 1), Nearest4("mappaItalia.csv", 3, col + 2)}
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

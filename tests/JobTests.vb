@@ -2,9 +2,6 @@ Imports System.IO
 
 ''' <summary>One test for each job of the window, each through Form1 as the program shows it.</summary>
 Public Class JobTests
-    Private Const g As Double = 9.81
-    Private Const Lat0 As Double = 45.82163, Lon0 As Double = 13.486897
-
     <Fact>
     Public Sub StartFillsTheInputsAndShowsTheDisclaimer()
         Using s As New Session
@@ -23,14 +20,12 @@ Public Class JobTests
         Using s As New Session
             s.Form.calc.PerformClick()
             Dim id As Integer
-            Dim ag = Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, 21, id) / g
-            Dim F0 = Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, 22)
-            Dim TC = Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, 23)
-            Assert.Equal({Math.Round(ag, 4), Math.Round(F0, 4), Math.Round(TC, 4), 475}, {s.Param(0), s.Param(1), s.Param(2), s.Param(3)})
+            Dim n = Session.Ntc(21, id)
+            Assert.Equal({Math.Round(n(0), 4), Math.Round(n(1), 4), Math.Round(n(2), 4), 475}, {s.Param(0), s.Param(1), s.Param(2), s.Param(3)})
             Assert.Equal("ID: " & id, s.Form.IDpts.Text)
             ' Soil A: S = 1, Tc = TC*; at T = 0 the ordinate is ag, at T = 1 s it is ag F0 Tc / T.
-            Assert.Equal(ag, s.Y(0), 9)
-            Assert.Equal(ag * F0 * TC, s.Y(100), 9)
+            Assert.Equal(n(0), s.Y(0), 9)
+            Assert.Equal(n(0) * n(1) * n(2), s.Y(100), 9)
         End Using
     End Sub
 
@@ -70,15 +65,13 @@ Public Class JobTests
             s.Form.spNTC.SelectedIndex = 1
             s.Form.fattq.Value = 2
             s.Form.adrs.PerformClick()
-            Dim ag = Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, 21) / g
-            Dim F0 = Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, 22)
-            Dim TC = Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, 23)
+            Dim n = Session.Ntc(21)
             ' T = 1 s lies past Tc: Se = Sa_el / q, Sd = Se g (T / 2 pi)^2, Sa = Se g / q.
-            Dim Se = ag * F0 * TC / 2
+            Dim Se = n(0) * n(1) * n(2) / 2
             Dim p = s.Form.zgc1.GraphPane.CurveList(0).Points(100)
             Assert.Equal("ADRS spectrum SLV", s.Form.zgc1.GraphPane.Title.Text)
-            Assert.Equal(Se * g / (4 * Math.PI ^ 2), p.X, 9)
-            Assert.Equal(Se * g / 2, p.Y, 9)
+            Assert.Equal(Se * Session.g / (4 * Math.PI ^ 2), p.X, 9)
+            Assert.Equal(Se * Session.g / 2, p.Y, 9)
         End Using
     End Sub
 
@@ -113,7 +106,7 @@ Public Class JobTests
             Assert.Equal("T [s];Sd_el;Sa_el;Sa_code;Sd_q;Sa_q;", lines(0))
             Dim f = lines(101).Split(";"c)
             Assert.Equal({"1", "0.3", "0.3", "0.0745", "2.943"}, {f(0), f(2), f(3), f(4), f(5)})
-            Assert.Equal(0.3 * g / (4 * Math.PI ^ 2), CDbl(f(1)), 9)
+            Assert.Equal(0.3 * Session.g / (4 * Math.PI ^ 2), CDbl(f(1)), 9)
 
             s.Form.salvasp.FileName = Path.Combine(dir, "sp.txt")
             s.Choose = Sub(d) Session.All(d).OfType(Of ComboBox)().First(Function(c) c.Items.Contains("TXT file")).SelectedIndex = 0
@@ -131,8 +124,8 @@ Public Class JobTests
             Assert.Equal("", s.Form.alBox.Text)
             s.Form.addr.Text = "Pescara"
             s.Form.Button4.PerformClick()
-            Assert.Equal(Session.Nearest4("mappaAlpha.csv", 1, Lat0, Lon0, 4), CDbl(s.Form.alBox.Text), 9)
-            Assert.Equal(Session.Nearest4("mappaAlpha.csv", 1, Lat0, Lon0, 3), CDbl(s.Form.kBox.Text), 9)
+            Assert.Equal(Session.Nearest4("mappaAlpha.csv", 1, 4), CDbl(s.Form.alBox.Text), 9)
+            Assert.Equal(Session.Nearest4("mappaAlpha.csv", 1, 3), CDbl(s.Form.kBox.Text), 9)
         End Using
     End Sub
 
@@ -158,7 +151,7 @@ Public Class JobTests
         Using s As New Session
             s.Form.vaiCoords.PerformClick()
             Dim html = File.ReadAllText(page)
-            Assert.Contains("embed.html?bbox=" & 0.99999 * Lon0 & "%2C" & 0.99999 * Lat0 & "%2C" & 1.00001 * Lon0 & "%2C" & 1.00001 * Lat0 & "&amp;layer=mapnik", html)
+            Assert.Contains("embed.html?bbox=" & 0.99999 * Session.Lon0 & "%2C" & 0.99999 * Session.Lat0 & "%2C" & 1.00001 * Session.Lon0 & "%2C" & 1.00001 * Session.Lat0 & "&amp;layer=mapnik", html)
             Assert.Contains("width=""" & s.Form.brow.Width - 5 & """", html)
         End Using
     End Sub

@@ -1,8 +1,5 @@
 ''' <summary>The rules that the spectra rest on, grouped.</summary>
 Public Class RuleTests
-    Private Const g As Double = 9.81
-    Private Const Lat0 As Double = 45.82163, Lon0 As Double = 13.486897
-
     <Fact>
     Public Sub LimitStatePicksReturnPeriodAndGridColumnAndSldSloForceQTo1()
         Using s As New Session
@@ -10,9 +7,7 @@ Public Class RuleTests
                 s.Form.slsel.SelectedItem = c.Item1
                 s.Form.fattq.Value = 3
                 s.Form.calc.PerformClick()
-                Dim expected = {Math.Round(Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, c.Item3) / g, 4),
-                                Math.Round(Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, c.Item3 + 1), 4),
-                                Math.Round(Session.Nearest4("mappaItalia.csv", 3, Lat0, Lon0, c.Item3 + 2), 4), c.Item2}
+                Dim expected = Session.Ntc(c.Item3).Select(Function(v) Math.Round(v, 4)).Concat({c.Item2})
                 Assert.Equal(expected, {s.Param(0), s.Param(1), s.Param(2), s.Param(3)})
                 Assert.Equal(c.Item4, s.Form.fattq.Value)
             Next
