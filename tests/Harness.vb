@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports ZedGraph
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
