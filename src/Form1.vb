@@ -1160,7 +1160,12 @@ Public Class Form1
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        Process.Start("https://www.openstreetmap.org/copyright")
+        Try
+            Process.Start("https://www.openstreetmap.org/copyright")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono's shell execute can't open a web address; the desktop's opener (xdg-open) can.
+            Process.Start("xdg-open", "https://www.openstreetmap.org/copyright")
+        End Try
     End Sub
 
 End Class
