@@ -45,9 +45,12 @@ Public Class Session
         Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(All(x)))
     End Function
 
-    ''' <summary>Clicks a label, as a user does on Set1, Set2 and "Distance km:".</summary>
-    Public Shared Sub Click(ByVal label As Control)
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {EventArgs.Empty})
+    ''' <summary>
+    ''' Clicks a label, as a user does on Set1, Set2 and "Distance km:"; on a link, raise is
+    ''' "OnLinkClicked" and e names the link.
+    ''' </summary>
+    Public Shared Sub Click(ByVal label As Control, Optional ByVal raise As String = "OnClick", Optional ByVal e As EventArgs = Nothing)
+        label.GetType().GetMethod(raise, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(label, {If(e, EventArgs.Empty)})
     End Sub
 
     ''' <summary>The ordinate at point i of curve c on the graph.</summary>

@@ -203,4 +203,26 @@ Public Class JobTests
             Assert.Equal(0.9 * 0.5 / 1.0, elastic(99).Y, 9)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LicenceLinkHandsTheAddressToTheBrowser()
+        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+        Dim script = Path.Combine(dir, "browser.sh"), got = Path.Combine(dir, "url.txt")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > """ & got & ".part"" && mv """ & got & ".part"" """ & got & """" & vbLf)
+        Process.Start("chmod", "+x " & script).WaitForExit()
+        Dim browser = Environment.GetEnvironmentVariable("BROWSER")
+        Environment.SetEnvironmentVariable("BROWSER", script)
+        Try
+            Using s As New Session
+                Session.Click(s.Form.LinkLabel1, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(s.Form.LinkLabel1.Links(0)))
+                For i = 1 To 100
+                    If File.Exists(got) Then Exit For
+                    Threading.Thread.Sleep(100)
+                Next
+                Assert.Equal("https://www.openstreetmap.org/copyright", File.ReadAllText(got))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", browser)
+        End Try
+    End Sub
 End Class
