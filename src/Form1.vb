@@ -285,9 +285,13 @@ Public Class Form1
 
     ''' <summary>
     ''' Both coordinates are given, so the place name is not used.
+    ''' An empty or non-numeric box leaves the map as it was.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vaiCoords.Click
-        cambiaInd(brow.Width, brow.Height, "Milano", lat.Text, lng.Text)
+        Try
+            cambiaInd(brow.Width, brow.Height, "Milano", lat.Text, lng.Text)
+        Catch ex As InvalidCastException
+        End Try
     End Sub
 
     ''' <summary>
@@ -581,9 +585,10 @@ Public Class Form1
 
     ''' <summary>
     ''' Weights each value by 1/d and normalises by the sum of weights. Example: p = 0.2, 0.3, 0.4,
-    ''' 0.5 at d = 1, 2, 2, 4 gives 0.675 / 2.25 = 0.3.
+    ''' 0.5 at d = 1, 2, 2, 4 gives 0.675 / 2.25 = 0.3. A site on a grid node (d1 = 0) takes p1.
     ''' </summary>
     Function interpLin(ByVal p1, ByVal p2, ByVal p3, ByVal p4, ByVal d1, ByVal d2, ByVal d3, ByVal d4) As Double
+        If d1 = 0 Then Return p1
         Dim ris As Double = (p1 / d1 + p2 / d2 + p3 / d3 + p4 / d4) / (1 / d1 + 1 / d2 + 1 / d3 + 1 / d4)
         Return ris
     End Function
@@ -614,7 +619,7 @@ Public Class Form1
         adrs_Click(Me, System.EventArgs.Empty)
 
         salvasp.FilterIndex = 2
-        salvasp.ShowDialog()
+        If salvasp.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         If salvasp.FileName <> "" Then
             Dim lsnap As New PointPairList
@@ -628,9 +633,9 @@ Public Class Form1
             For i = 0 To lista2.Count - 1
                 'elastic
                 T = lista(i).X
-                ' Sd = Se·g·(T/2π)². Example: Se = 0.5 g, T = 1 s, q = 1 gives 4.905·0.0253 ≈
+                ' Sd = Se·g·(T/2π)². Example: Se = 0.5 g, T = 1 s gives 4.905·0.0253 ≈
                 ' 0.124.
-                Se = lista(i).Y / qAll
+                Se = lista(i).Y
                 ' T = 0 becomes 0.001 s so TcAll/T in the ADRS formula stays finite; the exported
                 ' T column still shows the list value.
                 If T = 0 Then
@@ -694,7 +699,7 @@ Public Class Form1
                 TC = 0.25
                 TD = 1.2
             ElseIf soilType = "B" Then
-                S = 1.2
+                S = 1.35
                 TB = 0.05
                 TC = 0.25
                 TD = 1.2
@@ -771,7 +776,7 @@ Public Class Form1
                 Dim La1 As Double = 0
                 Dim t As Double = i * 0.01
                 If t < TB Then
-                    La1 = a * S * (1 + t / TB * (etaSmorz * 2.5 - 1))
+                    La1 = a * S * (2 / 3 + t / TB * (etaSmorz * 2.5 - 2 / 3))
                 ElseIf (t >= TB And t < TC) Then
                     La1 = a * S * etaSmorz * 2.5
                 ElseIf (t >= TC And t < TD) Then
@@ -830,7 +835,7 @@ Public Class Form1
                 TC = 0.25
                 TD = 1.2
             ElseIf ec8soil.Text = "B" Then
-                S = 1.2
+                S = 1.35
                 TB = 0.05
                 TC = 0.25
                 TD = 1.2
@@ -900,7 +905,7 @@ Public Class Form1
                 Dim La1 As Double = 0
                 Dim t As Double = i * 0.01
                 If t < TB Then
-                    La1 = a * S * (1 + t / TB * (etaSmorz * 2.5 - 1))
+                    La1 = a * S * (2 / 3 + t / TB * (etaSmorz * 2.5 - 2 / 3))
                 ElseIf (t >= TB And t < TC) Then
                     La1 = a * S * etaSmorz * 2.5
                 ElseIf (t >= TC And t < TD) Then
@@ -944,7 +949,7 @@ Public Class Form1
         If lista.Count > 0 Then
             For i = 0 To lista.Count - 1
                 T = lista(i).X
-                Se = lista(i).Y / qAll
+                Se = lista(i).Y
                 If T = 0 Then
                     T = 0.001
                 End If

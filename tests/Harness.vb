@@ -5,8 +5,8 @@ Imports System.Reflection
 ''' <summary>
 ''' Form1 created and shown as the program does; a timer answers every window it opens (message
 ''' boxes, the input box, the save dialog), recording its title and texts: Choose picks in it,
-''' Reply is typed in its first text box, and then its default button is pressed; with neither
-''' it is closed.
+''' Reply is typed in its first text box, if it has one, and then its default button is pressed;
+''' with neither it is closed.
 ''' </summary>
 Public Class Session
     Implements IDisposable
@@ -31,8 +31,8 @@ Public Class Session
             Dim box = All(f).OfType(Of TextBox)().FirstOrDefault()
             If Choose IsNot Nothing Then
                 Choose(f)
-            ElseIf Reply IsNot Nothing AndAlso box IsNot Nothing Then
-                box.Text = Reply
+            ElseIf Reply IsNot Nothing Then
+                If box IsNot Nothing Then box.Text = Reply
             Else
                 f.Close()
                 Continue For

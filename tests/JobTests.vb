@@ -56,6 +56,15 @@ Public Class JobTests
             Assert.Equal(0.875, s.Y(20), 9)
             Assert.Equal(0.875 * 0.4 / 1.0, s.Y(100), 9)
             Assert.Equal(0.875 * 0.4 * 2 / 9, s.Y(300), 9)
+            ' Type 2, soil B: S 1.35, plateau 0.35 * 1.35 * 2.5; the SLV design branch starts at 2/3 ag S.
+            s.Form.tp2.Checked = True
+            s.Form.ec8soil.SelectedItem = "B"
+            s.Form.calcEC8.PerformClick()
+            Assert.Equal(0.35 * 1.35 * 2.5, s.Y(20), 9)
+            s.Form.limStEC8.SelectedItem = "SLV"
+            s.Form.Ec8fattq.Value = 2
+            s.Form.calcEC8.PerformClick()
+            Assert.Equal(2 / 3 * 0.35 * 1.35, s.Y(0), 9)
         End Using
     End Sub
 
@@ -66,8 +75,8 @@ Public Class JobTests
             s.Form.fattq.Value = 2
             s.Form.adrs.PerformClick()
             Dim n = Session.Ntc(21)
-            ' T = 1 s lies past Tc: Se = Sa_el / q, Sd = Se g (T / 2 pi)^2, Sa = Se g / q.
-            Dim Se = n(0) * n(1) * n(2) / 2
+            ' T = 1 s lies past Tc: Se = Sa_el, Sd = Se g (T / 2 pi)^2, Sa = Se g / q.
+            Dim Se = n(0) * n(1) * n(2)
             Dim p = s.Form.zgc1.GraphPane.CurveList(0).Points(100)
             Assert.Equal("ADRS spectrum SLV", s.Form.zgc1.GraphPane.Title.Text)
             Assert.Equal(Se * Session.g / (4 * Math.PI ^ 2), p.X, 9)
@@ -99,19 +108,30 @@ Public Class JobTests
         Using s As New Session("0.2")
             s.Form.lng.Text = ""
             s.Form.salvasp.FileName = Path.Combine(dir, "sp.csv")
+            s.Form.spNTC.SelectedIndex = 1
+            s.Form.fattq.Value = 2
             s.Form.Button3.PerformClick()
-            ' ag 0.2, F0 2.5, Tc 0.6: Sa(1 s) = 0.3, Sd = 0.3 g / (2 pi)^2.
+            ' ag 0.2, F0 2.5, Tc 0.6, q 2: Sa_el(1 s) = 0.3, Sd = 0.3 g / (2 pi)^2, Sa_code 0.15, Sa_q = 0.3 g / 2.
             Dim lines = File.ReadAllLines(Path.Combine(dir, "sp.csv"))
             Assert.Equal(402, lines.Length)
             Assert.Equal("T [s];Sd_el;Sa_el;Sa_code;Sd_q;Sa_q;", lines(0))
             Dim f = lines(101).Split(";"c)
-            Assert.Equal({"1", "0.3", "0.3", "0.0745", "2.943"}, {f(0), f(2), f(3), f(4), f(5)})
+            Assert.Equal({"1", "0.3", "0.15", "0.0745"}, {f(0), f(2), f(3), f(4)})
             Assert.Equal(0.3 * Session.g / (4 * Math.PI ^ 2), CDbl(f(1)), 9)
+            Assert.Equal(0.3 * Session.g / 2, CDbl(f(5)), 4)
 
             s.Form.salvasp.FileName = Path.Combine(dir, "sp.txt")
             s.Choose = Sub(d) Session.All(d).OfType(Of ComboBox)().First(Function(c) c.Items.Contains("TXT file")).SelectedIndex = 0
             s.Form.Button3.PerformClick()
-            Assert.Equal(6, File.ReadAllLines(Path.Combine(dir, "sp.txt"))(101).Split(vbTab).Length)
+            Dim txt = File.ReadAllText(Path.Combine(dir, "sp.txt"))
+            Assert.Equal(6, txt.Split({vbLf}, StringSplitOptions.None)(101).Split(vbTab).Length)
+
+            ' Cancelling the dialog writes nothing over the last file.
+            s.Choose = Nothing
+            s.Reply = Nothing
+            s.Form.fattq.Value = 3
+            s.Form.Button3.PerformClick()
+            Assert.Equal(txt, File.ReadAllText(Path.Combine(dir, "sp.txt")))
         End Using
     End Sub
 
@@ -153,6 +173,10 @@ Public Class JobTests
             Dim html = File.ReadAllText(page)
             Assert.Contains("embed.html?bbox=" & 0.99999 * Session.Lon0 & "%2C" & 0.99999 * Session.Lat0 & "%2C" & 1.00001 * Session.Lon0 & "%2C" & 1.00001 * Session.Lat0 & "&amp;layer=mapnik", html)
             Assert.Contains("width=""" & s.Form.brow.Width - 5 & """", html)
+            ' An empty box leaves the map as it was.
+            s.Form.lng.Text = ""
+            s.Form.vaiCoords.PerformClick()
+            Assert.Equal(html, File.ReadAllText(page))
         End Using
     End Sub
 
@@ -193,11 +217,13 @@ Public Class JobTests
     <Fact>
     Public Sub Ec8SpectrumCalledFromOutside()
         Using f As New MapAPI.Form1
-            ' Soil B type 1 (S 1.2, TB 0.15, TC 0.5, TD 2), q 2: plateau 0.3 * 1.2 * 2.5 / 2 = 0.45,
-            ' never below 0.2 ag = 0.06.
+            ' Soil B type 1 (S 1.2, TB 0.15, TC 0.5, TD 2), q 2: starts at 2/3 * 0.3 * 1.2 = 0.24,
+            ' plateau 0.3 * 1.2 * 2.5 / 2 = 0.45, never below 0.2 ag = 0.06.
             Dim design = f.spettroEC8(0.05, "B", 0.3, True, 2, "ULS")
             Assert.Equal(401, design.Count)
-            Assert.Equal({0.36, 0.45, 0.225, 0.06}, {design(0).Y, design(30).Y, design(100).Y, design(300).Y}.Select(Function(v) Math.Round(v, 9)))
+            Assert.Equal({0.24, 0.45, 0.225, 0.06}, {design(0).Y, design(30).Y, design(100).Y, design(300).Y}.Select(Function(v) Math.Round(v, 9)))
+            ' Type 2 soil B: S 1.35, plateau 0.3 * 1.35 * 2.5 / 2.
+            Assert.Equal(0.3 * 1.35 * 2.5 / 2, f.spettroEC8(0.05, "B", 0.3, False, 2, "ULS")(20).Y, 9)
             Dim elastic = f.spettroEC8(0.05, "B", 0.3, True, 2, "ULS", True)
             Assert.Equal(0.01, elastic(0).X, 9)
             Assert.Equal(0.9 * 0.5 / 1.0, elastic(99).Y, 9)
