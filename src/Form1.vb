@@ -184,23 +184,23 @@ Public Class Form1
 
     Private Sub addr_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles addr.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Button1_Click(Me, System.EventArgs.Empty)
+            vaiIndirizzo_Click(Me, System.EventArgs.Empty)
         End If
     End Sub
 
     Private Sub lat_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lat.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Button2_Click(Me, System.EventArgs.Empty)
+            vaiCoords_Click(Me, System.EventArgs.Empty)
         End If
     End Sub
 
     Private Sub lng_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles lng.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Button2_Click(Me, System.EventArgs.Empty)
+            vaiCoords_Click(Me, System.EventArgs.Empty)
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vaiIndirizzo.Click
+    Private Sub vaiIndirizzo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vaiIndirizzo.Click
         If addr.Text <> "" Then
             cambiaInd(brow.Width, brow.Height, addr.Text)
         End If
@@ -239,24 +239,24 @@ Public Class Form1
                 Exit Sub
             End If
 
-            Dim jobArray() As String = repl.Split(" ".ToString.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim tokens() As String = repl.Split(" ".ToString.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
             Dim latS As String()
             Dim lonS As String()
             Dim bbS As String()
             Dim numS As String
-            For i = 0 To jobArray.Length - 1
-                If jobArray(i).StartsWith("lat=") Then
-                    latS = jobArray(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            For i = 0 To tokens.Length - 1
+                If tokens(i).StartsWith("lat=") Then
+                    latS = tokens(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     latV = Double.Parse(latS(1).Replace(",", "").Replace("'", ""))
                     lat.Text = latV
                 End If
-                If jobArray(i).StartsWith("lon=") Then
-                    lonS = jobArray(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+                If tokens(i).StartsWith("lon=") Then
+                    lonS = tokens(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     lonV = Double.Parse(lonS(1).Replace(",", "").Replace("'", ""))
                     lng.Text = lonV
                 End If
-                If jobArray(i).StartsWith("boundingbox=") Then
-                    bbS = jobArray(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+                If tokens(i).StartsWith("boundingbox=") Then
+                    bbS = tokens(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     bbox = bbS(1).Replace(Chr(34), "")
                     Dim bb2() As String = bbox.Split(",".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
                     ' The geocoder's boundingbox is latmin,latmax,lonmin,lonmax; it is reordered
@@ -287,7 +287,7 @@ Public Class Form1
     ''' Both coordinates are given, so the place name is not used.
     ''' An empty or non-numeric box leaves the map as it was.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vaiCoords.Click
+    Private Sub vaiCoords_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles vaiCoords.Click
         Try
             cambiaInd(brow.Width, brow.Height, "Milano", lat.Text, lng.Text)
         Catch ex As InvalidCastException
@@ -971,7 +971,7 @@ Public Class Form1
     ''' If the graph currently shows ADRS, recomputes to return to a period axis, then overlays the
     ''' elastic curve in green without clearing.
     ''' </summary>
-    Private Sub Button4_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles showEl.Click
+    Private Sub showEl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles showEl.Click
         'Show elastic spectrum
         If adrsPlot = True Then
             If tb1.SelectedIndex = 1 Then
