@@ -239,7 +239,7 @@ Public Class Form1
                 Exit Sub
             End If
 
-            Dim tokens() As String = repl.Split(" ".ToString.ToCharArray, StringSplitOptions.RemoveEmptyEntries)
+            Dim tokens() As String = repl.Split(" ".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
             Dim latS As String()
             Dim lonS As String()
             Dim bbS As String()
@@ -402,28 +402,28 @@ Public Class Form1
             ' Second pass fetches distance and parameters for the four ids found; IDpts ends up
             ' showing whichever of them comes last in file order.
             For i = 0 To 10750
-                If Double.Parse(dist.Values(0).ToString) = lettura(i, 0) Then
+                If dist.Values(0) = lettura(i, 0) Then
                     d1 = getDistance(lettura(i, 2), lettura(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                     ag1 = lettura(i, col2)
                     F01 = lettura(i, col2 + 1)
                     TC1 = lettura(i, col2 + 2)
                     IDpts.Text = "ID: " & lettura(i, 0)
                 End If
-                If Double.Parse(dist.Values(1).ToString) = lettura(i, 0) Then
+                If dist.Values(1) = lettura(i, 0) Then
                     d2 = getDistance(lettura(i, 2), lettura(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                     ag2 = lettura(i, col2)
                     F02 = lettura(i, col2 + 1)
                     TC2 = lettura(i, col2 + 2)
                     IDpts.Text = "ID: " & lettura(i, 0)
                 End If
-                If Double.Parse(dist.Values(2).ToString) = lettura(i, 0) Then
+                If dist.Values(2) = lettura(i, 0) Then
                     d3 = getDistance(lettura(i, 2), lettura(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                     ag3 = lettura(i, col2)
                     F03 = lettura(i, col2 + 1)
                     TC3 = lettura(i, col2 + 2)
                     IDpts.Text = "ID: " & lettura(i, 0)
                 End If
-                If Double.Parse(dist.Values(3).ToString) = lettura(i, 0) Then
+                If dist.Values(3) = lettura(i, 0) Then
                     d4 = getDistance(lettura(i, 2), lettura(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                     ag4 = lettura(i, col2)
                     F04 = lettura(i, col2 + 1)
@@ -1060,22 +1060,22 @@ Public Class Form1
             distA.Add(getDistance(mappaA(i, 2), mappaA(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text)), CInt(mappaA(i, 0)))
         Next
         For i = 0 To 10750
-            If Double.Parse(distA.Values(0).ToString) = mappaA(i, 0) Then
+            If distA.Values(0) = mappaA(i, 0) Then
                 d1 = getDistance(mappaA(i, 2), mappaA(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                 aStar = mappaA(i, 4)
                 k1 = mappaA(i, 3)
             End If
-            If Double.Parse(distA.Values(1).ToString) = mappaA(i, 0) Then
+            If distA.Values(1) = mappaA(i, 0) Then
                 d2 = getDistance(mappaA(i, 2), mappaA(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                 aStar2 = mappaA(i, 4)
                 k2 = mappaA(i, 3)
             End If
-            If Double.Parse(distA.Values(2).ToString) = mappaA(i, 0) Then
+            If distA.Values(2) = mappaA(i, 0) Then
                 d3 = getDistance(mappaA(i, 2), mappaA(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                 aStar3 = mappaA(i, 4)
                 k3 = mappaA(i, 3)
             End If
-            If Double.Parse(distA.Values(3).ToString) = mappaA(i, 0) Then
+            If distA.Values(3) = mappaA(i, 0) Then
                 d4 = getDistance(mappaA(i, 2), mappaA(i, 1), Double.Parse(lat.Text), Double.Parse(lng.Text))
                 aStar4 = mappaA(i, 4)
                 k4 = mappaA(i, 3)
