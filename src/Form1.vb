@@ -243,7 +243,6 @@ Public Class Form1
             Dim latS As String()
             Dim lonS As String()
             Dim bbS As String()
-            Dim numS As String
             For i = 0 To tokens.Length - 1
                 If tokens(i).StartsWith("lat=") Then
                     latS = tokens(i).Split("=".ToCharArray, StringSplitOptions.RemoveEmptyEntries)
@@ -589,8 +588,7 @@ Public Class Form1
     ''' </summary>
     Function interpLin(ByVal p1, ByVal p2, ByVal p3, ByVal p4, ByVal d1, ByVal d2, ByVal d3, ByVal d4) As Double
         If d1 = 0 Then Return p1
-        Dim ris As Double = (p1 / d1 + p2 / d2 + p3 / d3 + p4 / d4) / (1 / d1 + 1 / d2 + 1 / d3 + 1 / d4)
-        Return ris
+        Return (p1 / d1 + p2 / d2 + p3 / d3 + p4 / d4) / (1 / d1 + 1 / d2 + 1 / d3 + 1 / d4)
     End Function
 
     Private Sub slsel_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles slsel.SelectedIndexChanged
@@ -622,7 +620,6 @@ Public Class Form1
         If salvasp.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         If salvasp.FileName <> "" Then
-            Dim lsnap As New PointPairList
             Dim out As New StreamWriter(salvasp.FileName, False)
             Dim s As String
 
@@ -983,7 +980,6 @@ Public Class Form1
         End If
         listaEl = New PointPairList(lista)
         CreateGraph(listaEl, "", "T [s]", "Sa [g]", Color.Green, True)
-        Exit Sub
     End Sub
 
     ''' <summary>
@@ -1096,7 +1092,7 @@ Public Class Form1
     Public Function convertiWGS84toED50(ByVal Lon As Double, ByVal Lat As Double) As PointF
         Dim semiA As Double
         Dim bAx As Double
-        Dim ris As New PointF(CSng(Lat), CSng(Lon))
+        Dim ris As PointF
         Dim da, dfl, dPhi, dLam, dX, dY, dZ, fl, est, etaG, phi, fE, fuso, arc, nu, t1, t2, t3, e1, e2, k0 As Double
         Dim lam As Double = Lon * Math.PI * (1 / 180)
         phi = Lat * Math.PI * (1 / 180)
@@ -1151,8 +1147,7 @@ Public Class Form1
         nord = (t1 + t2 + t3) * k0
         e1 = nu * Math.Cos(phi) * lam + 1 / 6 * nu * Math.Cos(phi) ^ 3 * (1 - tphi ^ 2 + etaG ^ 2) * lam ^ 3
         e2 = 1 / 120 * nu * Math.Cos(phi) ^ 5 * (5 - 18 * tphi ^ 2 + tphi ^ 4 + 14 * etaG ^ 2 - 58 * etaG ^ 2 * tphi ^ 2) * lam ^ 5
-        Dim sumE As Double = e1 + e2
-        est = sumE * k0 + fE
+        est = (e1 + e2) * k0 + fE
         Return ris
     End Function
 
