@@ -1108,8 +1108,8 @@ Public Class Form1
         Dim lim12, mc, nord As Double
         Dim rho As Double = semiA * (1 - ecc ^ 2) / (1 - ecc ^ 2 * Math.Sin(phi) ^ 2) ^ 1.5
         nu = semiA / (1 - ecc ^ 2 * Math.Sin(phi) ^ 2) ^ 0.5
-        dPhi = (-dX * Math.Sin(phi) * Math.Cos(lam) - dY * Math.Sin(phi) * Math.Sin(lam) + dZ * Math.Cos(phi) + (semiA * dfl + fl * da) * Math.Sin(2 * phi)) / (rho * Math.Sin(0.00000484813681109536))
-        dLam = (-dX * Math.Sin(lam) + dY * Math.Cos(lam)) / (nu * Math.Cos(phi) * Math.Sin(0.00000484813681109536))
+        dPhi = (-dX * Math.Sin(phi) * Math.Cos(lam) - dY * Math.Sin(phi) * Math.Sin(lam) + dZ * Math.Cos(phi) + (semiA * dfl + fl * da) * Math.Sin(2 * phi)) / (rho * Math.Sin(Math.PI / 180 / 3600))
+        dLam = (-dX * Math.Sin(lam) + dY * Math.Cos(lam)) / (nu * Math.Cos(phi) * Math.Sin(Math.PI / 180 / 3600))
         ' dPhi and dLam come out in arcseconds, hence the division by 3600 before converting to
         ' radians.
         phi -= dPhi / 3600 * Math.PI / 180
@@ -1120,12 +1120,12 @@ Public Class Form1
         ris = New PointF(CSng(lonD), CSng(latD))
         lam = lonD * Math.PI / 180
         phi = latD * Math.PI / 180
-        lim12 = 0.20943951023931956
+        lim12 = 12 * (Math.PI / 180)
         If lam - lim12 < 0 Then
             fuso = 32
-        ElseIf lam - lim12 > 0 & lam <= 0.3141592653589793 Then
+        ElseIf lam - lim12 > 0 & lam <= 18 * (Math.PI / 180) Then
             fuso = 33
-        ElseIf lam > 0.3141592653589793 Then
+        ElseIf lam > 18 * (Math.PI / 180) Then
             fuso = 34
         End If
         fE = 500000
